@@ -2,8 +2,6 @@
 ' queries that the program makes from an inventory: the XML file that the environment variable
 ' WMI_DATA names, read at each query. Each element is one WMI object, its name the class and its
 ' attributes the properties; an object's associators are the elements nested directly in it.
-Imports System.Text.RegularExpressions
-Imports System.Xml.Linq
 
 Namespace System.Management
 
@@ -20,7 +18,7 @@ Namespace System.Management
         ''' </summary>
         Public Function [Get]() As List(Of ManagementObject)
             Dim path As String = Environment.GetEnvironmentVariable("WMI_DATA")
-            If String.IsNullOrEmpty(path) Then Throw New ManagementException("WMI is not reachable: WMI_DATA names no inventory")
+            If String.IsNullOrEmpty(path) Then Throw New InvalidOperationException("WMI is not reachable: WMI_DATA names no inventory")
             Dim objects As IEnumerable(Of XElement) = XDocument.Load(path).Descendants()
             Dim selectQuery As Match = Regex.Match(query, "^\s*SELECT\s.*\sFROM\s+(\w+)\s*$", RegexOptions.IgnoreCase)
             Dim associatorsQuery As Match = Regex.Match(query, "^\s*ASSOCIATORS\s+OF\s+\{(\w+)\.(\w+)='([^']*)'\}", RegexOptions.IgnoreCase)
@@ -31,7 +29,7 @@ Namespace System.Management
                                             New ManagementObject(o).Item(associatorsQuery.Groups(2).Value) = associatorsQuery.Groups(3).Value).
                                   SelectMany(Function(o) o.Elements())
             Else
-                Throw New ManagementException("Invalid query: " & query)
+                Throw New ArgumentException("Invalid query: " & query)
             End If
             Return objects.Select(Function(o) New ManagementObject(o)).ToList()
         End Function
@@ -74,14 +72,6 @@ Namespace System.Management
                 Return CInt(Item("DriveType"))
             End Get
         End Property
-    End Class
-
-    Public Class ManagementException
-        Inherits Exception
-
-        Public Sub New(message As String)
-            MyBase.New(message)
-        End Sub
     End Class
 
 End Namespace
