@@ -8,10 +8,10 @@ Module USBSerialNo
     ''' </summary>
     Function GetUSBSerialNo(ByVal DriveLetter As String)
         Try
-            Dim strufpDeviceID As String = _
+            Dim strPNPDeviceID As String = _
                     findDeviceFromDriveLetter(DriveLetter)
-            If Trim(strufpDeviceID) <> "" Then
-                GetUSBSerialNo = formatSerialNo(strufpDeviceID)
+            If Trim(strPNPDeviceID) <> "" Then
+                GetUSBSerialNo = formatSerialNo(strPNPDeviceID)
             Else
                 GetUSBSerialNo = ""
 
