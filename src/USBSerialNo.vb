@@ -27,7 +27,6 @@ Module USBSerialNo
 
         Try
             Dim wmilogicaldisk As Object
-            Dim wmidiskpartition As Object
             Dim wmidiskdrive As Object
             Dim strPNPDeviceID As String
             Dim wmiObjects As Object
